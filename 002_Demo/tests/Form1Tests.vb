@@ -1,0 +1,70 @@
+Imports System.IO
+Imports System.Text
+Imports System.Windows.Forms
+Imports Xunit
+
+' Form1's jobs, clicked on a shown form with the spooler and ADODB stand-ins in place. The tests
+' share one class, so they run in turn: they share the spooler's state and testdb.mdb.
+Public Class Form1Tests
+    Implements IDisposable
+
+    Private ReadOnly spool As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Private ReadOnly printer As String = Path.Combine(spool, "T90")
+    Private ReadOnly form As New Form1()
+
+    Public Sub New()
+        Directory.CreateDirectory(printer)
+        Environment.SetEnvironmentVariable("SPOOL_DIR", spool)
+        form.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        form.btnClose.PerformClick()
+        form.Dispose()
+        Directory.Delete(spool, True)
+    End Sub
+
+    <Fact>
+    Public Sub PrintBillSendsTheWholeReceiptAsOneJob()
+        form.btnOpen.PerformClick()
+        form.btnPrint.PerformClick()
+
+        ' Latin-1 maps each byte to one character, so the job's raw bytes can be compared as text.
+        Dim job As String = Encoding.GetEncoding(28591).GetString(File.ReadAllBytes(Directory.GetFiles(printer).Single()))
+        Assert.StartsWith(New String(ControlChars.NullChar, 5) & ChrW(27) & "!xSAMPLE STORE" & vbCrLf, job)
+        Assert.Contains(vbCrLf & "   Invoice             1001" & vbCrLf, job)
+        Assert.Contains(vbCrLf & "   Rice 5kg" & vbCrLf & "           12.50      0.50      12.00  " & vbCrLf, job)
+        Assert.Contains(vbCrLf & "   Cooking Oil" & vbCrLf & "           1,234.50   34.50     1,200.0" & vbCrLf, job)
+        ' The GB2312 bytes of the Chinese part of the third row's name.
+        Assert.Contains(vbCrLf & "   " & ChrW(&HC2) & ChrW(&HCC) & ChrW(&HB2) & ChrW(&HE8) & " Green Tea" & vbCrLf &
+                        "           3.00       0.00      3.00   " & vbCrLf, job)
+        Assert.EndsWith(vbCrLf & "  The Sample Store Management" & vbCrLf & ChrW(29) & "VB" & ChrW(0) & ChrW(0), job)
+    End Sub
+
+    <Fact>
+    Public Sub ClosePrinterBringsTheButtonsBack()
+        form.btnOpen.PerformClick()
+        Assert.False(form.btnOpen.Enabled)
+        Assert.True(form.btnPrint.Enabled And form.btnClose.Enabled)
+
+        form.btnClose.PerformClick()
+
+        Assert.True(form.btnOpen.Enabled)
+        Assert.False(form.btnPrint.Enabled Or form.btnClose.Enabled)
+        form.btnOpen.PerformClick()
+        Assert.False(form.btnOpen.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub PrintBillWithoutTheDatabaseFailsAndPrintsNothing()
+        Dim database As String = Path.Combine(Application.StartupPath, "testdb.mdb")
+        File.Move(database, database & ".away")
+        Try
+            form.btnOpen.PerformClick()
+            Assert.Throws(Of FileNotFoundException)(Sub() form.btnPrint.PerformClick())
+        Finally
+            File.Move(database & ".away", database)
+        End Try
+        Assert.Empty(Directory.GetFiles(printer))
+    End Sub
+End Class
