@@ -10,11 +10,12 @@ Public Class Form1Tests
 
     Private ReadOnly spool As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
     Private ReadOnly printer As String = Path.Combine(spool, "T90")
-    Private ReadOnly form As New Form1()
+    Private ReadOnly form As Form1
 
     Public Sub New()
         Directory.CreateDirectory(printer)
         Environment.SetEnvironmentVariable("SPOOL_DIR", spool)
+        form = New Form1()
         form.Show()
     End Sub
 
@@ -58,12 +59,13 @@ Public Class Form1Tests
     <Fact>
     Public Sub PrintBillWithoutTheDatabaseFailsAndPrintsNothing()
         Dim database As String = Path.Combine(Application.StartupPath, "testdb.mdb")
-        File.Move(database, database & ".away")
+        Dim away As String = Path.Combine(spool, "testdb.mdb")
+        File.Move(database, away)
         Try
             form.btnOpen.PerformClick()
             Assert.Throws(Of FileNotFoundException)(Sub() form.btnPrint.PerformClick())
         Finally
-            File.Move(database & ".away", database)
+            File.Move(away, database)
         End Try
         Assert.Empty(Directory.GetFiles(printer))
     End Sub
