@@ -1,8 +1,6 @@
 ' Stand-in for ADODB and the Jet OLE DB provider, which need COM and can't be had here.
 ' Connection opens the Access file that its Data Source names; Recordset reads the rows of a
 ' SELECT * FROM table from it through mdbtools' mdb-json, typed as ADO gives them.
-Imports System.Collections.Generic
-Imports System.Diagnostics
 Imports System.IO
 Imports System.Text
 Imports System.Text.RegularExpressions
