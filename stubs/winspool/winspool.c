@@ -3,6 +3,7 @@
    A printer exists when a folder of its name exists in the spool folder (SPOOL_DIR, else the
    current folder). Each document from StartDocPrinterA to EndDocPrinter becomes a new file in
    that folder holding exactly the bytes that WritePrinter got. */
+#include <errno.h>
 #include <fcntl.h>
 #include <limits.h>
 #include <stdio.h>
@@ -55,6 +56,8 @@ int StartDocPrinterA(int handle, int level, DOC_INFO_1 *doc)
         p->job = open(path, O_WRONLY | O_CREAT | O_EXCL, 0644);
         if (p->job >= 0)
             return n;
+        if (errno != EEXIST)
+            break;
     }
     return 0;
 }
