@@ -37,11 +37,16 @@ Public Class Form1
 
             'Start a print Job  
             hr = StartDocPrinter(hPrinter, 1, MyDoc)
-            ' A zero result means StartDocPrinter failed. The job is ended and the handle closed.
+            ' A zero result means StartDocPrinter failed. The job is ended, the handle closed and
+            ' released, and the buttons set as after Close Printer.
             If hr = 0 Then
                 MessageBox.Show("StartDocPrinter")
                 success = EndDocPrinter(hPrinter)
                 success = ClosePrinter(hPrinter)
+                hPrinter = 0
+                btnPrint.Enabled = False
+                btnClose.Enabled = False
+                btnOpen.Enabled = True
             Else
                 ' GB2312 keeps bytes below 128 unchanged, so the ESC and GS control codes reach
                 ' the printer as written.
@@ -125,13 +130,13 @@ Public Class Form1
             str = Space(40)
             ' Columns are found by inserting into a 40-space line, so each inserted amount pushes
             ' later text right. For example, "1,234.50" at index 11 fills columns 11 to 18, and
-            ' the discount then starts at 22. A long amount can push the next one past the cut.
+            ' the discount then starts at 22. A long amount can run into the next one.
             str = str.Insert(11, Format(db_rec.Fields("Price").Value, "##,##0.00"))
             str = str.Insert(22, Format(db_rec.Fields("Discount").Value, "##,##0.00"))
             str = str.Insert(32, Format(db_rec.Fields("Total").Value, "##,##0.00"))
-            ' Keeps 39 characters, which drops the padding pushed out by the three inserts and
-            ' anything that overflowed.
-            str = Mid(str, 1, 39)
+            ' Keeps 39 characters, which drops the padding pushed out by the three inserts, or more
+            ' where a long total reaches past them, so that no digit is dropped.
+            str = Mid(str, 1, Math.Max(39, Len(RTrim(str))))
             PrintStr = PrintStr & str & vbNewLine
 
             db_rec.MoveNext()

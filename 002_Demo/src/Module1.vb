@@ -114,8 +114,8 @@ Module Module1
 	
 	Public Structure PRINTER_DEFAULTS
 		Dim pDatatype As String
-		Dim pDevMode As DEVMODE
-		Dim DesiredAccess As Long
+		Dim pDevMode As IntPtr
+		Dim DesiredAccess As Integer
 	End Structure
 	
 	Public Const STANDARD_RIGHTS_REQUIRED As Integer = 983040

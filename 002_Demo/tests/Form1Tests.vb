@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Runtime.InteropServices
 Imports System.Text
 Imports System.Windows.Forms
 Imports Xunit
@@ -35,11 +36,18 @@ Public Class Form1Tests
         Assert.StartsWith(New String(ControlChars.NullChar, 5) & ChrW(27) & "!xSAMPLE STORE" & vbCrLf, job)
         Assert.Contains(vbCrLf & "   Invoice             1001" & vbCrLf, job)
         Assert.Contains(vbCrLf & "   Rice 5kg" & vbCrLf & "           12.50      0.50      12.00  " & vbCrLf, job)
-        Assert.Contains(vbCrLf & "   Cooking Oil" & vbCrLf & "           1,234.50   34.50     1,200.0" & vbCrLf, job)
+        Assert.Contains(vbCrLf & "   Cooking Oil" & vbCrLf & "           1,234.50   34.50     1,200.00" & vbCrLf, job)
         ' The GB2312 bytes of the Chinese part of the third row's name.
         Assert.Contains(vbCrLf & "   " & ChrW(&HC2) & ChrW(&HCC) & ChrW(&HB2) & ChrW(&HE8) & " Green Tea" & vbCrLf &
                         "           3.00       0.00      3.00   " & vbCrLf, job)
         Assert.EndsWith(vbCrLf & "  The Sample Store Management" & vbCrLf & ChrW(29) & "VB" & ChrW(0) & ChrW(0), job)
+    End Sub
+
+    <Fact>
+    Public Sub OpenPrinterPassesTheDefaultsInTheSpoolersLayout()
+        ' The spooler reads a data type pointer, a DEVMODE pointer and then a 32-bit access mask.
+        Assert.Equal(2 * IntPtr.Size, Marshal.OffsetOf(GetType(PRINTER_DEFAULTS), "DesiredAccess").ToInt32())
+        Assert.Equal(3 * IntPtr.Size, Marshal.SizeOf(GetType(PRINTER_DEFAULTS)))
     End Sub
 
     <Fact>
