@@ -37,16 +37,12 @@ Public Class Form1
 
             'Start a print Job  
             hr = StartDocPrinter(hPrinter, 1, MyDoc)
-            ' A zero result means StartDocPrinter failed. The job is ended, the handle closed and
-            ' released, and the buttons set as after Close Printer.
+            ' A zero result means StartDocPrinter failed. The job is ended and the printer closed
+            ' as Close Printer does, which releases the handle and sets the buttons.
             If hr = 0 Then
                 MessageBox.Show("StartDocPrinter")
                 success = EndDocPrinter(hPrinter)
-                success = ClosePrinter(hPrinter)
-                hPrinter = 0
-                btnPrint.Enabled = False
-                btnClose.Enabled = False
-                btnOpen.Enabled = True
+                btnClose_Click(btnClose, EventArgs.Empty)
             Else
                 ' GB2312 keeps bytes below 128 unchanged, so the ESC and GS control codes reach
                 ' the printer as written.
