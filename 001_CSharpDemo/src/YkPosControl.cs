@@ -36,9 +36,7 @@ namespace CSharpDemo
         public static int  InitPrinter()
         {
 
-                    int ok = YkPosDll.InitPrinter();
-
-                    return ok;
+                    return YkPosDll.InitPrinter();
         }
 
          public static int PrintStr(StringBuilder pstr)
@@ -48,7 +46,7 @@ namespace CSharpDemo
 
          public static int IsConnected()
         {
-                  return YkPosDll.IsConnected();;
+                  return YkPosDll.IsConnected();
         }
 
          public static int FeedPaper()

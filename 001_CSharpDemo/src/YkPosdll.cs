@@ -35,30 +35,23 @@ namespace CSharpDemo
             public static int OpenDevice()
             {
                 // Port 13 and baud 0 are hard-coded, so every OpenDevice call uses them.
-                int iRet = YkOpenDevice(13, 0);
-
-                return iRet;
+                return YkOpenDevice(13, 0);
             }	// 打开端口
 
             public static int CloseDevice()	// 关闭端口
             {
-                int iRet = YkCloseDevice();
-                return iRet;
+                return YkCloseDevice();
             }
 
             public static int IsConnected()
             {
-                int iRet = YkIsConnected();
-
-                return iRet;
+                return YkIsConnected();
             }
 
 
             public static int InitPrinter()	// 初始化打印机
             {
-                int iRet = YkInitPrinter();
-
-                return iRet;
+                return YkInitPrinter();
             }
 
 
@@ -68,24 +61,18 @@ namespace CSharpDemo
             /// </summary>
             public static int PrintStr([MarshalAs(UnmanagedType.LPStr)]StringBuilder pstr)	// 打印一行字符串
             {
-                int iRet = YkPrintStr(pstr);
-
-                return iRet;
+                return YkPrintStr(pstr);
             }
 
             public static int FeedPaper() // 换行
             {
-               int iRet = YkFeedPaper();
-
-                return iRet;
+               return YkFeedPaper();
             }
 
             public static int GetStatus()
             {
                 // The byte argument is always 0 here, so only one status query is ever made.
-                int iRet = YkGetStatus(0);
-
-                return iRet;
+                return YkGetStatus(0);
             }
         }
     }
