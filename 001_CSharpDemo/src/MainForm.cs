@@ -17,10 +17,8 @@ namespace CSharpDemo
                 /// </summary>
                 private void btnOpen_Click(object sender, EventArgs e)
         {
-            string strTips = "";
-             
              int iOpen = YkPosControl.OpenDevice();
-             strTips = iOpen.ToString();
+             string strTips = iOpen.ToString();
              MessageBox.Show(strTips);
                
         }
@@ -41,9 +39,9 @@ namespace CSharpDemo
               // ANSI code page.
               StringBuilder pStr = new StringBuilder(str);   
 
-           int iPrint =    YkPosControl.PrintStr(pStr);  
+           YkPosControl.PrintStr(pStr);
            
-                             str =  YkPosControl.FeedPaper().ToString();
+                             YkPosControl.FeedPaper();
 
                              
                                       // Only this status code reaches the message box.
