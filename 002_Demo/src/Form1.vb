@@ -20,9 +20,8 @@ Public Class Form1
     ''' </summary>
     Private hPrinter As Integer = 0
     ' This function is used print a string.It does not add page-breaks.
-    Public Function WriteData(ByVal strData As String) As MaskedTextBox
+    Public Sub WriteData(ByVal strData As String)
 
-        Dim strDataBuff(100) As Byte
         ' Nothing is sent unless a printer is open.
         If (hPrinter <> 0) Then
             Dim MyDoc As DOC_INFO_1
@@ -56,7 +55,7 @@ Public Class Form1
             End If
         End If
 
-    End Function
+    End Sub
 
     Private Sub btnOpen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOpen.Click
         Dim pd As Module1.PRINTER_DEFAULTS
