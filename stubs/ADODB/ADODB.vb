@@ -37,10 +37,10 @@ Public Class Recordset
         info.RedirectStandardOutput = True
         info.StandardOutputEncoding = Encoding.UTF8
         Dim output As String
-        Using reader As Process = Process.Start(info)
-            output = reader.StandardOutput.ReadToEnd()
-            reader.WaitForExit()
-            If reader.ExitCode <> 0 Then Throw New IOException("mdb-json could not read " & query.Groups(1).Value & " from " & ActiveConnection.DataSource)
+        Using mdbJson As Process = Process.Start(info)
+            output = mdbJson.StandardOutput.ReadToEnd()
+            mdbJson.WaitForExit()
+            If mdbJson.ExitCode <> 0 Then Throw New IOException("mdb-json could not read " & query.Groups(1).Value & " from " & ActiveConnection.DataSource)
         End Using
         Dim json As New JavaScriptSerializer()
         rows.Clear()
